@@ -65,7 +65,7 @@ donguMiktar:
         Dim offset As Int64 = 0
         Dim strRes As String
 
-        Dim strAdress As String = "http://www.shop.example/rest1/product/getProducts"
+        Dim strAdress As String = txtServisAdresi.Text & "product/getProducts"
         Dim DataResults As Dictionary(Of String, Object)
         Dim results As String
         Dim rNode As XmlNode
