@@ -195,7 +195,7 @@ Partial Public Class Form1
         xSql1 = xSql1 & ",'" & xdata("CustomerName").ToString().Replace("'", "''") & "'"
         xSql1 = xSql1 & ",'" & xdata("CustomerName").ToString().Replace("'", "''") & "'"
         xSql1 = xSql1 & ",'" & MalToplami & "'"
-        xSql1 = xSql1 & ",'" & SqlMetni(xdata("OrderTotalPrice") + xdata("VoucherDiscountValue")) & "'"
+        xSql1 = xSql1 & ",'" & SqlMetni(Val(xdata("OrderTotalPrice")) + Val(xdata("VoucherDiscountValue"))) & "'"
         xSql1 = xSql1 & ",'" & SqlMetni(IIf(xdata("VoucherDiscountValue") = "", 0, xdata("VoucherDiscountValue"))) & "'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"

@@ -7,6 +7,8 @@ Imports NebimToTsoft
 ''' </summary>
 Module FormDriver
     Public Const ShopAddress As String = "http://127.0.0.1:8080/rest1/"
+    ''' <summary>The program's product name, under which it saves its settings.</summary>
+    Public Const SettingsName As String = "NebimToTsoft"
 
     Function OpenForm() As Form1
         Dim form As New Form1
@@ -37,7 +39,11 @@ Module FormDriver
     ''' </summary>
     Function Click(form As Form1, button As Button) As List(Of String)
         Dim shown As New List(Of String)
-        form.TabControl1.SelectedTab = CType(button.Parent, TabPage)
+        Dim page As Control = button.Parent
+        While TypeOf page IsNot TabPage
+            page = page.Parent
+        End While
+        form.TabControl1.SelectedTab = page
         Dim watcher As New Timer With {.Interval = 50}
         AddHandler watcher.Tick,
             Sub()
@@ -59,5 +65,35 @@ Module FormDriver
             watcher.Stop()
         End Try
         Return shown
+    End Function
+End Module
+
+''' <summary>What the tests read from the stand-ins behind the program.</summary>
+Module StandIns
+    ''' <summary>Runs sql on the sample Nebim database through the program's own GDTable.</summary>
+    Function Nebim(sql As String) As DataTable
+        Return Form1.GDTable(sql, NebimConnection())
+    End Function
+
+    Function NebimConnection() As SqlClient.SqlConnection
+        Return New SqlClient.SqlConnection("Server=127.0.0.1;Database=nebim;User Id=nebim;Password=nebim")
+    End Function
+
+    ''' <summary>Posts fields to the T-Soft stand-in with a fresh token and returns its reply.</summary>
+    Function Shop(path As String, ParamArray fields() As String) As Newtonsoft.Json.Linq.JObject
+        Dim web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+        Dim login = Newtonsoft.Json.Linq.JObject.Parse(web.UploadString(ShopAddress & "auth/login/demo", "pass=PASSWORD"))
+        Dim body As String = "token=" & login("data")("token").ToString()
+        For i As Integer = 0 To fields.Length - 1 Step 2
+            body &= "&" & fields(i) & "=" & Net.WebUtility.UrlEncode(fields(i + 1))
+        Next
+        web.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+        Return Newtonsoft.Json.Linq.JObject.Parse(web.UploadString(ShopAddress & path, body))
+    End Function
+
+    ''' <summary>The site's product with code, with the given columns.</summary>
+    Function ShopProduct(code As String, columns As String) As Newtonsoft.Json.Linq.JObject
+        Dim reply = Shop("product/getProducts", "columns", "ProductCode," & columns, "start", "0", "limit", "500")
+        Return reply("data").Children(Of Newtonsoft.Json.Linq.JObject)().Single(Function(p) p("ProductCode").ToString() = code)
     End Function
 End Module

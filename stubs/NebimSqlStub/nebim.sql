@@ -67,7 +67,8 @@ create table tbMusteriKefil1 (nMusteriID int primary key, sAdi text, sSoyadi tex
 create table tbMusteriKefil2 (like tbMusteriKefil1 including all);
 create table tbMusteriNufusu (nMusteriID int primary key, sBabaAdi text, sAnneAdi text, sDogumYeri text, sMedeniHali text,
   sNufusIl text, sNufusIlce text, dteDogumTarihi timestamp, sMahalle text, sCilt text, sAileSiraNo text, sSiraNo text,
-  sVerildigiYer text, sVerilisNedeni text, sKayitNo text, sSeriNo text, sCuzdanNo text, sTCKimlikNo text, sKanGrubu text, sDini text);
+  sVerildigiYer text, sVerilisNedeni text, sKayitNo text, sSeriNo text, sCuzdanNo text, sTCKimlikNo text, sKanGrubu text, sDini text,
+  sEhliyetNo text);
 
 create table tbAlisVeris (nAlisverisID int primary key, sFisTipi text, dteFaturaTarihi timestamp, nGirisCikis int, lFaturaNo text,
   nMusteriID int, sMagaza text, sKasiyerRumuzu text, sAdi text, sSoyadi text, lMalToplami numeric(18,4), lMalBedeli numeric(18,4),

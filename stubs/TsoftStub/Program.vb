@@ -117,7 +117,11 @@ Module Program
             Dim start As Integer = CInt(form("start")), limit As Integer = CInt(form("limit"))
             Dim page As New JsonArray()
             For i As Integer = start To Math.Min(start + limit, Products().Count) - 1
-                page.Add(New JsonObject From {{"ProductCode", Products()(i)("ProductCode").ToString()}})
+                Dim item As New JsonObject
+                For Each column As String In form("columns").Split(","c)
+                    item(column) = If(Products()(i)(column) Is Nothing, Nothing, Products()(i)(column).DeepClone())
+                Next
+                page.Add(item)
                 changed.Add(Products()(i)("ProductCode").ToString())
             Next
             note = "start " & start & ", limit " & limit & ": " & String.Join(",", changed) & " of " & Products().Count
