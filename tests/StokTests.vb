@@ -38,6 +38,15 @@ Public Class StokTests
     End Sub
 
     <Fact>
+    Public Sub ListeYenileShowsTheDatabasesErrorForAnUnknownClassType()
+        Using form = OpenForm()
+            form.txtSecimS.Text = "99"
+            Assert.Contains("ssinifkodu99", Assert.Single(Click(form, form.btnStokListe)))
+            Assert.Empty(Grid(form))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SiteyeAktarSendsTheSelectedProductsWithSubProductsPricesAndRelations()
         Using form = OpenForm()
             Click(form, form.btnStokListe)

@@ -156,7 +156,9 @@ Class TdsSession
                         Dim rows As Integer = SendRows(reader, statements(i))
                         Done(more Or DoneCount, &HC1, rows)
                         Console.WriteLine(summary & " -> " & rows & " rows")
-                    ElseIf i > 0 OrElse Not dateFormat.Success Then
+                    ElseIf i = 0 AndAlso dateFormat.Success Then
+                        Done(more, &HC3, 0)
+                    Else
                         Done(more Or DoneCount, &HC3, Math.Max(reader.RecordsAffected, 0))
                         Console.WriteLine(summary & " -> " & reader.RecordsAffected & " changed")
                     End If
@@ -167,7 +169,6 @@ Class TdsSession
                 Return
             End Try
         Next
-        If statements.Count = 1 AndAlso dateFormat.Success Then Done(0, 0, 0)
     End Sub
 
     Private Function SendRows(reader As NpgsqlDataReader, sql As String) As Integer

@@ -81,6 +81,11 @@ Module Program
         Return Nothing
     End Function
 
+    Private Function NoProduct(code As String, ByRef note As String) As JsonObject
+        note = "no product " & code
+        Return Result(False, Nothing, "Ürün bulunamadı: " & code)
+    End Function
+
     ''' <summary>"2026-12-5T00:00:00Z" as the program writes it.</summary>
     Private Function ParseStamp(text As String) As DateTime
         Dim parts() As String = text.TrimEnd("Z"c).Split("T"c)
@@ -136,37 +141,23 @@ Module Program
             Next
             note = "stored " & String.Join(", ", changed)
 
-        ElseIf callPath = "subProduct/addSubProducts" Then
+        ElseIf callPath = "subProduct/addSubProducts" OrElse callPath = "product/updateCustomerGroupPrice" Then
+            ' sub-products by SubProductCode under MainProductCode, prices by CustomerGroupCode under ProductCode
+            Dim subProducts As Boolean = callPath.StartsWith("sub")
+            Dim owner As String = If(subProducts, "MainProductCode", "ProductCode")
+            Dim key As String = If(subProducts, "SubProductCode", "CustomerGroupCode")
             For Each item As JsonObject In data
-                Dim product As JsonObject = Find(Products(), "ProductCode", item("MainProductCode").ToString())
-                If product Is Nothing Then
-                    note = "no product " & item("MainProductCode").ToString()
-                    Return Result(False, Nothing, "Ürün bulunamadı: " & item("MainProductCode").ToString())
-                End If
-                Store(ChildList(product, "SubProducts"), "SubProductCode", item)
-                changed.Add(item("SubProductCode").ToString() & " stock " & item("Stock").ToString())
-            Next
-            note = "stored " & String.Join(", ", changed)
-
-        ElseIf callPath = "product/updateCustomerGroupPrice" Then
-            For Each item As JsonObject In data
-                Dim product As JsonObject = Find(Products(), "ProductCode", item("ProductCode").ToString())
-                If product Is Nothing Then
-                    note = "no product " & item("ProductCode").ToString()
-                    Return Result(False, Nothing, "Ürün bulunamadı: " & item("ProductCode").ToString())
-                End If
-                Store(ChildList(product, "CustomerGroupPrices"), "CustomerGroupCode", item)
-                changed.Add(item("ProductCode").ToString() & "/" & item("CustomerGroupCode").ToString())
+                Dim product As JsonObject = Find(Products(), "ProductCode", item(owner).ToString())
+                If product Is Nothing Then Return NoProduct(item(owner).ToString(), note)
+                Store(ChildList(product, If(subProducts, "SubProducts", "CustomerGroupPrices")), key, item)
+                changed.Add(item(owner).ToString() & "/" & item(key).ToString() & If(subProducts, " stock " & item("Stock").ToString(), ""))
             Next
             note = "stored " & String.Join(", ", changed)
 
         ElseIf callPath.StartsWith("product/setRelatedProducts/") Then
             Dim code As String = callPath.Substring(27)
             Dim product As JsonObject = Find(Products(), "ProductCode", code)
-            If product Is Nothing Then
-                note = "no product " & code
-                Return Result(False, Nothing, "Ürün bulunamadı: " & code)
-            End If
+            If product Is Nothing Then Return NoProduct(code, note)
             product("RelatedProductsBlock1") = data("RelatedProductsBlock1").ToString()
             note = code & " related " & data("RelatedProductsBlock1").ToString()
 
