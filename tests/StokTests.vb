@@ -87,11 +87,11 @@ Public Class StokTests
         Dim products = Shop("product/getProducts", "columns", "ProductCode,Stock,SubProducts", "start", "0", "limit", "500")("data")
         Assert.NotEmpty(products)
         For Each product In products
-            Dim sizes = product("SubProducts").Select(Function(s) s("SubProductCode").ToString()).Where(Function(code) stock.ContainsKey(code)).ToList()
-            For Each size In product("SubProducts").Where(Function(s) stock.ContainsKey(s("SubProductCode").ToString()))
+            Dim sizes = product("SubProducts").Where(Function(s) stock.ContainsKey(s("SubProductCode").ToString())).ToList()
+            For Each size In sizes
                 Assert.Equal(stock(size("SubProductCode").ToString()), CDbl(size("Stock")))
             Next
-            Assert.Equal(sizes.Sum(Function(code) stock(code)), CDbl(product("Stock")))
+            Assert.Equal(sizes.Sum(Function(s) stock(s("SubProductCode").ToString())), CDbl(product("Stock")))
         Next
     End Sub
 

@@ -43,17 +43,20 @@ Module SqlText
     End Sub
 
     ''' <summary>
-    ''' The name SQL Server gives a result column: the alias or column as the SQL spells it, the
+    ''' The names SQL Server gives the result columns: the alias or column as the SQL spells it, the
     ''' schema's spelling for "select *", and none for an expression that has no alias.
     ''' </summary>
-    Function ColumnName(pgName As String, sql As String) As String
+    Function ColumnNames(pgNames As IEnumerable(Of String), sql As String) As List(Of String)
         Dim bare As String = Regex.Replace(sql, "'[^']*'", "''")
-        Dim named As Match = Regex.Match(bare, "\bas\s+(" & Regex.Escape(pgName) & ")\b", Flags)
-        If named.Success Then Return named.Groups(1).Value
         Dim names As New Dictionary(Of String, String)
         AddNames(bare, names)
-        Dim spelled As String = Nothing
-        If names.TryGetValue(pgName, spelled) OrElse SchemaNames.TryGetValue(pgName, spelled) Then Return spelled
-        Return ""
+        Return pgNames.Select(
+            Function(pgName)
+                Dim named As Match = Regex.Match(bare, "\bas\s+(" & Regex.Escape(pgName) & ")\b", Flags)
+                If named.Success Then Return named.Groups(1).Value
+                Dim spelled As String = Nothing
+                If names.TryGetValue(pgName, spelled) OrElse SchemaNames.TryGetValue(pgName, spelled) Then Return spelled
+                Return ""
+            End Function).ToList()
     End Function
 End Module

@@ -173,6 +173,7 @@ Class TdsSession
 
     Private Function SendRows(reader As NpgsqlDataReader, sql As String) As Integer
         Dim kinds(reader.FieldCount - 1) As Kind
+        Dim names = SqlText.ColumnNames(Enumerable.Range(0, reader.FieldCount).Select(Function(c) reader.GetName(c)), sql)
         output.Write(CByte(&H81)) : output.Write(CUShort(reader.FieldCount))
         For c As Integer = 0 To reader.FieldCount - 1
             Dim type As Type = reader.GetFieldType(c)
@@ -188,7 +189,7 @@ Class TdsSession
                 Case Kind.DateTime : output.Write(New Byte() {&H6F, 8})
                 Case Kind.Text : output.Write(CByte(&HE7)) : output.Write(&HFFFFUS) : output.Write(Collation)
             End Select
-            BVarchar(output, SqlText.ColumnName(reader.GetName(c), sql))
+            BVarchar(output, names(c))
         Next
         Dim rows As Integer = 0
         While reader.Read()
