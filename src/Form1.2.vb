@@ -30,10 +30,13 @@ Partial Public Class Form1
         ' Drops the trailing "&", so the example body becomes "a=1&b=x+y". An empty PostData makes
         ' the length -1 here, and Substring throws.
         Dim byteData() As Byte = enc.GetBytes(sb.ToString.Substring(0, sb.ToString.Length - 1))
-        request.GetRequestStream.Write(byteData, 0, byteData.Length)
+        Using requestStream As Stream = request.GetRequestStream
+            requestStream.Write(byteData, 0, byteData.Length)
+        End Using
         ' A non-success HTTP status raises a WebException here instead of returning a response.
-        Dim response As HttpWebResponse = DirectCast(request.GetResponse, HttpWebResponse)
-        Json = New StreamReader(response.GetResponseStream).ReadToEnd()
+        Using response As HttpWebResponse = DirectCast(request.GetResponse, HttpWebResponse), reader As New StreamReader(response.GetResponseStream)
+            Json = reader.ReadToEnd()
+        End Using
         Dim jsonText = Json
         Dim Jsons As JsonSerializer = New JsonSerializer()
 

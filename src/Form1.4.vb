@@ -92,7 +92,7 @@ Partial Public Class Form1
             Dim vsss = xrow.Cells(11).OwningColumn.DataPropertyName
 
             prdts &= """ProductCode"": """ & RTrim(xrow.Cells("sModel").Value) & RTrim(xrow.Cells("srenk").Value) & ""","
-            prdts &= """ProductName"": """ & RTrim(xrow.Cells("stokAciklama1").Value) & " - " & RTrim(xrow.Cells("sRenkAdi").Value) & ""","
+            prdts &= """ProductName"": """ & Replace(RTrim(xrow.Cells("stokAciklama1").Value) & " - " & RTrim(xrow.Cells("sRenkAdi").Value), """", "'") & ""","
             prdts &= """DefaultCategoryCode"": ""T25"","
             prdts &= """SupplierProductCode"": """ & RTrim(IIf(IsDBNull(xrow.Cells("stokAciklama5").Value), "", xrow.Cells("stokAciklama5").Value)) & ""","
             prdts &= """Barcode"": """ & "" & """, "
@@ -152,9 +152,9 @@ Partial Public Class Form1
             prdts &= """Label5"": " & 0 & ","
             prdts &= """Label6"": " & 0 & ","
             prdts &= """Label7"": " & 0 & ","
-            prdts &= """Label8"": " & IIf(xrow.Cells("SinifKodu8").Value = 8, 1, 0) & ","
-            prdts &= """Label9"": " & IIf(xrow.Cells("SinifKodu8").Value = 9, 1, 0) & ","
-            prdts &= """Label10"": " & IIf(xrow.Cells("SinifKodu8").Value = 10, 1, 0) & " "
+            prdts &= """Label8"": " & IIf(Val(xrow.Cells("SinifKodu8").Value & "") = 8, 1, 0) & ","
+            prdts &= """Label9"": " & IIf(Val(xrow.Cells("SinifKodu8").Value & "") = 9, 1, 0) & ","
+            prdts &= """Label10"": " & IIf(Val(xrow.Cells("SinifKodu8").Value & "") = 10, 1, 0) & " "
             prdts &= "}"
 
             indirimStr &= IIf(indirimStr <> "", ",", "[")
@@ -168,8 +168,7 @@ Partial Public Class Form1
         doc.LoadXml(PostEt(addproductUrl, postData))
         result = PostSonucu(doc)
         If result = True Then
-            addsubproduct(subprdts)
-            addcustomergroupprice(indirimStr)
+            result = addsubproduct(subprdts) And addcustomergroupprice(indirimStr)
 
             Dim cnsa As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
             For Each xrow As DataGridViewRow In xrows

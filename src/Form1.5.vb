@@ -52,6 +52,7 @@ Partial Public Class Form1
     End Sub
     Private Function SiteKodlari()
         ServisLogin()
+        Dim yenidenGiris As Boolean = False
 donguMiktar:
         Dim KodList As String = ""
 
@@ -74,6 +75,7 @@ donguMiktar:
         results = ""
 
 LBAsa:
+        KodSayisi = TSiteKod
         DataResults = New Dictionary(Of String, Object) From {
       {"token", txtServisToken.Text},
       {"columns", "ProductCode"},
@@ -89,6 +91,9 @@ LBAsa:
                     Select Case subNode.Name
                         Case "success"
                             If subNode.InnerText = "false" Then
+                                ' One new login is tried; if the service still refuses, paging ends here.
+                                If yenidenGiris Then Return results
+                                yenidenGiris = True
                                 txtServisToken.Text = ""
                                 ServisLogin()
                                 GoTo donguMiktar
@@ -113,7 +118,8 @@ LBAsa:
             End If
         Next
 
-        If TSiteKod <> TSiteMik Then
+        ' Pages are asked for until the reported total is reached or a page brings no new code.
+        If TSiteKod < TSiteMik And TSiteKod > KodSayisi Then
             offset += limit
             GoTo LBAsa
         End If
@@ -169,7 +175,7 @@ LBAsa:
         sqlCumle += " ,isnull(tbSSinif1.sAciklama,'') as SinifAdi1"
 
         sqlCumle += " ,isnull(sSinifkodu2,'') as SinifKodu2"
-        sqlCumle += " ,isnull(tbSSinif2.sAciklama,'') as SinifAdi1"
+        sqlCumle += " ,isnull(tbSSinif2.sAciklama,'') as SinifAdi2"
         sqlCumle += " ,isnull(sSinifkodu2,'') as SinifKodu2"
         sqlCumle += " ,isnull(tbSSinif2.sAciklama,'') as SinifAdi2"
 
@@ -293,7 +299,8 @@ LBAsa:
         sqlCumle &= " from tbStokFisiDetayi where tbStokFisiDetayi.nStokID=tbStok.nStokID) as Miktar "
 
         sqlCumle &= " from tbStok "
-        sqlCumle &= " where trim(sModel)+trim(sRenk) in (" & kodlar & ")"
+        sqlCumle &= " where trim(sModel)+trim(sRenk) in (" & IIf(kodlar = "", "''", kodlar) & ")"
+        sqlCumle &= " order by sModel, sRenk"
         dttbl = New DataTable
         dttbl = GDTable(sqlCumle, nebimconn)
         Return dttbl
@@ -329,6 +336,7 @@ LBAsa:
         Dim DataSt As Dictionary(Of String, Object)
         Dim kkrunkod As String = ""
         StokSayisi = 0
+        If xtbl.Rows.Count = 0 Then Return sonuc
 
         For Each drw As DataRow In xtbl.Rows
 

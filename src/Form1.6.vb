@@ -116,7 +116,7 @@ Partial Public Class Form1
     ''' a space before the suffix: "ABCDEFGHIJ1234" with "M" gives "ABCDEFGHIJ1234 M", while "AB12"
     ''' with "M" gives "AB12M".
     ''' </summary>
-    Public Function StokKoduCevir(ByVal xproductcode As String, ByVal xpropert1 As String, ByVal xproperty2 As String) As String
+    Public Function StokKoduCevir(ByVal xproductcode As String, ByVal xpropert1 As Object, ByVal xproperty2 As Object) As String
         Dim xdeger As String = ""
         If IsDBNull(xpropert1) Then
             xpropert1 = ""
@@ -174,14 +174,16 @@ Partial Public Class Form1
 
 
 
-            ' Matches the payment type on its trimmed description; quotes are doubled for SQL.
-            ddata = GDTable("select sOdemeSekli from tbOdemeSekli where rtrim(sAciklama)='" & Convert.ToString(row.Cells("Bank").Value).Replace("'", "''") & "'", Nebimcon, "dmy")
+            ' Matches the payment type on its trimmed description, the one that addtbOdeme records:
+            ' card payments go to "PAYU KREDİ KARTI", others to the Bank text. Quotes are doubled for SQL.
+            Dim odemeAciklama As String = Convert.ToString(IIf(row.Cells("PaymentType").Value = "Kredi Kartı", "PAYU KREDİ KARTI", row.Cells("Bank").Value))
+            ddata = GDTable("select sOdemeSekli from tbOdemeSekli where rtrim(sAciklama)='" & odemeAciklama.Replace("'", "''") & "'", Nebimcon, "dmy")
             If ddata.Rows.Count = 0 Then
 
                 satirdata = stokdegerleriDataTable.NewRow()
 
                 satirdata("Islem") = row.Cells("OrderCode").Value
-                satirdata("Kodu") = row.Cells("Bank").Value
+                satirdata("Kodu") = odemeAciklama
                 satirdata("Aciklamasi") = "Odeme Şekli Nebim Sisteminde bulunamadi"
                 stokdegerleriDataTable.Rows.Add(satirdata)
 

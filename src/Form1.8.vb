@@ -13,7 +13,7 @@ Partial Public Class Form1
         Dim nebimConnection As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text & "")
         Dim nStokFisiID As String
         Dim kdvTutari_ As Decimal
-        Dim KDVOrani As Decimal
+        Dim KDVOrani As Double
         Dim sKodu As String
         For Each ROW_ As DataRow In xDet.Rows
 
@@ -55,7 +55,7 @@ Partial Public Class Form1
             xSql = xSql & ",'0'"
 
             kdvTutari_ = ROW_("SellingPriceWithoutDiscount") - IIf(IsDBNull(ROW_("SellingPriceWithoutVat")), 0, ROW_("SellingPriceWithoutVat"))
-            KDVOrani = IIf(kdvTutari_ > 0, (kdvTutari_ / ROW_("SellingPriceWithoutDiscount")) * 100, 0)
+            KDVOrani = IIf(kdvTutari_ > 0, (kdvTutari_ / (ROW_("SellingPriceWithoutDiscount") - kdvTutari_)) * 100, 0)
             KDVOrani = IIf(KDVOrani > 99.99, 99.99, KDVOrani)
             xSql = xSql & ",'" & (ROW_("SellingPriceWithoutDiscount") - kdvTutari_) / ROW_("Quantity") & "'"
             xSql = xSql & ",'" & ROW_("SellingPriceWithoutDiscount") - kdvTutari_ & "'"
@@ -148,23 +148,23 @@ Partial Public Class Form1
 
                 Case KDVsiz
 
-                    If rw("SellingPriceWithoutVat") > 0 Then
-                        KDVTutari = KDVTutari + rw("SellingPriceWithoutDiscount")
-                        KDVsizToplam = KDVsizToplam + (rw("SellingPriceWithoutVat") - rw("SellingPriceWithoutDiscount"))
+                    If IIf(IsDBNull(rw("SellingPriceWithoutVat")), 0, rw("SellingPriceWithoutVat")) > 0 Then
+                        KDVTutari = KDVTutari + (rw("SellingPriceWithoutDiscount") - rw("SellingPriceWithoutVat"))
+                        KDVsizToplam = KDVsizToplam + rw("SellingPriceWithoutVat")
                     End If
 
                 Case KDVsiz1
 
-                    If rw("SellingPriceWithoutVat") > 0 Then
-                        KDVTutari1 = KDVTutari1 + rw("SellingPriceWithoutDiscount")
-                        KDVsizToplam1 = KDVsizToplam1 + (rw("SellingPriceWithoutVat") - rw("SellingPriceWithoutDiscount"))
+                    If IIf(IsDBNull(rw("SellingPriceWithoutVat")), 0, rw("SellingPriceWithoutVat")) > 0 Then
+                        KDVTutari1 = KDVTutari1 + (rw("SellingPriceWithoutDiscount") - rw("SellingPriceWithoutVat"))
+                        KDVsizToplam1 = KDVsizToplam1 + rw("SellingPriceWithoutVat")
                     End If
 
                 Case KDVsiz2
 
-                    If rw("SellingPriceWithoutVat") > 0 Then
-                        KDVTutari2 = KDVTutari2 + rw("SellingPriceWithoutDiscount")
-                        KDVsizToplam2 = KDVsizToplam2 + (rw("SellingPriceWithoutVat") - rw("SellingPriceWithoutDiscount"))
+                    If IIf(IsDBNull(rw("SellingPriceWithoutVat")), 0, rw("SellingPriceWithoutVat")) > 0 Then
+                        KDVTutari2 = KDVTutari2 + (rw("SellingPriceWithoutDiscount") - rw("SellingPriceWithoutVat"))
+                        KDVsizToplam2 = KDVsizToplam2 + rw("SellingPriceWithoutVat")
                     End If
 
             End Select

@@ -64,6 +64,8 @@ Module SayiYazi
                         End If
                     Else
                         sonuc = birler(gelen(Len(tl) - 3)) & " BİN" & birler(gelen(Len(tl) - 2)) & " YÜZ" & onlar(gelen(3)) & birler(gelen(4))
+                        ' Turkish says BİN, not BİR BİN, for one thousand.
+                        sonuc = Replace(sonuc, "BİR BİN", "BİN")
                     End If
                 Else
                     sonuc = birler(gelen(Len(tl) - 2)) & " YÜZ" & onlar(gelen(2)) & birler(gelen(3))
@@ -78,13 +80,14 @@ Module SayiYazi
         End If
 
         sonuc = Replace(sonuc, "SIFIR BİN", "")
-        ' Drops a zero hundreds group, so 2005 becomes " İKİ BİN  BEŞ".
+        ' Drops a zero hundreds group, so 2005 becomes " İKİ BİN  BEŞ" until the double spaces are
+        ' folded below.
         sonuc = Replace(sonuc, "SIFIR YÜZ", "")
         ' Turkish says YÜZ, not BİR YÜZ, for one hundred.
         sonuc = Replace(sonuc, "BİR YÜZ", "YÜZ")
         sonuc = Replace(sonuc, " SIFIR", " ")
-        sonuc = Replace(sonuc, " ", " ")
-        sonuc = Replace(sonuc, " ", " ")
+        sonuc = Replace(sonuc, "  ", " ")
+        sonuc = Replace(sonuc, "  ", " ")
 
         Return sonuc
 

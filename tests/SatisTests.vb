@@ -68,11 +68,15 @@ Public Class SatisTests
         Assert.Equal("1", Transferred("TS1002"))
 
         Dim sales = Nebim("select lFaturaNo, lMalBedeli, lMalIskontoTutari, lNetTutar, nKargoKdvOrani, lKargoTutari, sYaziIle, nAlisverisID, " &
+                          "nKdvOrani1, lKdv1, lKdvMatrahi1, nKdvOrani2, lKdv2, lKdvMatrahi2, " &
                           "(select sAdi from tbMusteri where tbMusteri.nMusteriID=tbAlisVeris.nMusteriID) as Musteri from tbAlisVeris").Rows.Cast(Of DataRow)()
         Dim card = sales.Single(Function(r) r("lFaturaNo") = "1001")
         Assert.Equal("Ayşe Yılmaz", card("Musteri"))
         Assert.Equal(280.0, card("lNetTutar"))
         Assert.Equal(" İKİ YÜZ SEKSEN  TL,   KRŞ", card("sYaziIle"))
+        ' VAT groups: rate, VAT and the VAT-exclusive total of the 60 (50 + 10) and 220 (200 + 20) lines
+        Assert.Equal({20.0, 10.0, 50.0, 10.0, 20.0, 200.0},
+                     {"nKdvOrani1", "lKdv1", "lKdvMatrahi1", "nKdvOrani2", "lKdv2", "lKdvMatrahi2"}.Select(Function(c) CDbl(card(c))).ToArray())
         Dim transfer = sales.Single(Function(r) r("lFaturaNo") = "1002")
         Assert.Equal(100.0, transfer("lMalBedeli"))
         Assert.Equal(10.0, transfer("lMalIskontoTutari"))
@@ -90,10 +94,11 @@ Public Class SatisTests
         Assert.Equal("B10", Nebim("select sSinifKodu1 from tbMusteriSinifi where nMusteriID=(select nMusteriID from tbMusteri where lKodu='501')").Rows(0)(0))
 
         ' a stock line per order line and the cargo line, each tied to its sale
-        Dim lines = Nebim("select sStokKodu, lCikisMiktar1, sDepo, nAlisverisID from tbStokFisiDetayi where nAlisverisID is not null").Rows.Cast(Of DataRow)()
+        Dim lines = Nebim("select sStokKodu, lCikisMiktar1, sDepo, nAlisverisID, nKdvYuzdesi from tbStokFisiDetayi where nAlisverisID is not null").Rows.Cast(Of DataRow)()
         Assert.Equal({"ELBISE2026AKRM S=2", "KARGOBEDELI1=1", "MDL100BYZL=1", "MDL100SYHM=1"},
                      lines.Select(Function(r) r("sStokKodu") & "=" & r("lCikisMiktar1")).OrderBy(Function(s) s).ToArray())
         Assert.Equal(transfer("nAlisverisID"), lines.Single(Function(r) r("sStokKodu") = "KARGOBEDELI1")("nAlisverisID"))
+        Assert.Equal(20.0, CDbl(lines.Single(Function(r) r("sStokKodu") = "MDL100SYHM")("nKdvYuzdesi")), 6)
         Assert.Equal(before - 1, CDbl(Nebim(stockSql).Rows(0)(0)))
 
         Dim payments = Nebim("select nAlisverisID, sOdemeSekli, lOdemeTutar from tbOdeme").Rows.Cast(Of DataRow)()
@@ -116,13 +121,42 @@ Public Class SatisTests
         Assert.Empty(Nebim("select * from tbAlisVeris where lFaturaNo in ('1003','1004')").Rows)
     End Sub
 
+    <Fact>
+    Public Sub NebimeAktarChecksTheCardMethodAndTakesLinesWithoutColourOrNetPrice()
+        ' TS1007 is paid by card; its second line has no colour (Property1) and no VAT-exclusive price
+        Form1.GDSql("update tbOdemeSekli set sAciklama = 'PAYU' where sOdemeSekli = 'PY'", NebimConnection())
+        Try
+            Using form = OpenForm()
+                form.dteTarih.Value = New Date(2026, 12, 6)
+                Click(form, form.btnOrderList)
+                SelectOrders(form, "TS1007")
+                Assert.Equal({"TS1007|PAYU KREDİ KARTI|Odeme Şekli Nebim Sisteminde bulunamadi"}, Click(form, form.btnNebimAdd))
+            End Using
+            Assert.Empty(Nebim("select * from tbAlisVeris where lFaturaNo = '1007'").Rows)
+        Finally
+            Form1.GDSql("update tbOdemeSekli set sAciklama = 'PAYU KREDİ KARTI' where sOdemeSekli = 'PY'", NebimConnection())
+        End Try
+        Using form = OpenForm()
+            form.dteTarih.Value = New Date(2026, 12, 6)
+            Click(form, form.btnOrderList)
+            SelectOrders(form, "TS1007")
+            Assert.Empty(Click(form, form.btnNebimAdd))
+        End Using
+        Assert.Equal("1", Transferred("TS1007"))
+        Dim sale = Nebim("select nAlisverisID, nKdvOrani1, lKdv1, lKdvMatrahi1 from tbAlisVeris where lFaturaNo = '1007'").Rows(0)
+        Assert.Equal({20.0, 10.0, 50.0}, {"nKdvOrani1", "lKdv1", "lKdvMatrahi1"}.Select(Function(c) CDbl(sale(c))).ToArray())
+        Assert.Equal({"MDL100BYZS", "MDL100SYHL"}, Nebim("select sStokKodu from tbStokFisiDetayi where nAlisverisID = " & sale("nAlisverisID") & " order by 1").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal("PY", Nebim("select sOdemeSekli from tbOdeme where nAlisverisID = " & sale("nAlisverisID")).Rows(0)(0))
+    End Sub
+
     <Theory>
     <InlineData("7", " YEDİ TL,   KRŞ")>
     <InlineData("45", " KIRK BEŞ TL,   KRŞ")>
     <InlineData("305", " ÜÇ YÜZ BEŞ TL,   KRŞ")>
-    <InlineData("2005", " İKİ BİN  BEŞ TL,   KRŞ")>
+    <InlineData("1500", " BİN BEŞ YÜZ  TL,   KRŞ")>
+    <InlineData("2005", " İKİ BİN BEŞ TL,   KRŞ")>
     <InlineData("12345", " ON İKİ BİN ÜÇ YÜZ KIRK BEŞ TL,   KRŞ")>
-    <InlineData("120000", " YÜZ YİRMİ  BİN   TL,   KRŞ")>
+    <InlineData("120000", " YÜZ YİRMİ BİN  TL,   KRŞ")>
     <InlineData("12.5", " ON İKİ TL,  ELLİ  KRŞ")>
     <InlineData("100.05", " YÜZ  TL,  BEŞ KRŞ")>
     Public Sub SayiYaziSpellsTheAmount(amount As String, words As String)

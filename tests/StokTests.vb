@@ -48,14 +48,20 @@ Public Class StokTests
 
     <Fact>
     Public Sub SiteyeAktarSendsTheSelectedProductsWithSubProductsPricesAndRelations()
-        Using form = OpenForm()
-            Click(form, form.btnStokListe)
-            form.DataGridView1.ClearSelection()
-            For Each row As DataGridViewRow In form.DataGridView1.Rows
-                row.Selected = row.Cells("sModel").Value = "ELBISE2026A" AndAlso row.Cells("sRenk").Value = "LCV" OrElse row.Cells("sRenk").Value = "SYH"
-            Next
-            Assert.Empty(Click(form, form.btnSiteAdd))
-        End Using
+        ' black MDL100 has no class 8 code
+        Form1.GDSql("update tbStokSinifi set sSinifKodu8 = null where nStokID between 1 and 3", NebimConnection())
+        Try
+            Using form = OpenForm()
+                Click(form, form.btnStokListe)
+                form.DataGridView1.ClearSelection()
+                For Each row As DataGridViewRow In form.DataGridView1.Rows
+                    row.Selected = row.Cells("sModel").Value = "ELBISE2026A" AndAlso row.Cells("sRenk").Value = "LCV" OrElse row.Cells("sRenk").Value = "SYH"
+                Next
+                Assert.Empty(Click(form, form.btnSiteAdd))
+            End Using
+        Finally
+            Form1.GDSql("update tbStokSinifi set sSinifKodu8 = '8' where nStokID between 1 and 3", NebimConnection())
+        End Try
         Dim navy = ShopProduct("ELBISE2026ALCV", "SellingPrice,Stock,Vat,ShortDescription,Details,Label9,SubProducts,CustomerGroupPrices,RelatedProductsBlock1")
         Assert.Equal(200.0, CDbl(navy("SellingPrice")), 6)
         Assert.Equal("10", navy("Vat").ToString())
@@ -68,7 +74,9 @@ Public Class StokTests
         Assert.Equal("45", navy("Stock").ToString())
         Assert.Equal({"B10", "B20", "PRK"}, navy("CustomerGroupPrices").Select(Function(p) p("CustomerGroupCode").ToString()).ToArray())
         Assert.Equal("ELBISE2026AKRM", navy("RelatedProductsBlock1").ToString())
-        Assert.Equal("MDL100BYZ", ShopProduct("MDL100SYH", "RelatedProductsBlock1")("RelatedProductsBlock1").ToString())
+        Dim black = ShopProduct("MDL100SYH", "RelatedProductsBlock1,Label8")
+        Assert.Equal("MDL100BYZ", black("RelatedProductsBlock1").ToString())
+        Assert.Equal(0, CInt(black("Label8")))
     End Sub
 
     ''' <summary>Nebim's stock of each size of the site's products, over all depots.</summary>
@@ -79,6 +87,8 @@ Public Class StokTests
 
     <Fact>
     Public Sub MiktarGuncelleGivesTheSiteNebimsStock()
+        ' the first size of black MDL100 moves to the end of the table, apart from its other sizes
+        Form1.GDSql("update tbStok set sAciklama = sAciklama where nStokID = 1", NebimConnection())
         Using form = OpenForm()
             form.numLimit.Value = 2
             Assert.Empty(Click(form, form.btnStokUpd))
@@ -106,6 +116,12 @@ Public Class StokTests
         Finally
             Form1.GDSql("delete from tbStok where nStokID = 99", NebimConnection())
         End Try
+        ' a login that keeps failing ends the paging with the same error
+        Using form = OpenForm()
+            form.txtServisToken.Text = "stale"
+            form.txtServisParola.Text = "wrong"
+            Assert.Equal({"Hata Oluştu Stok Miktarlari Güncellenemedi..."}, Click(form, form.btnStokUpd))
+        End Using
     End Sub
 
     <Fact>

@@ -73,9 +73,9 @@ create table tbMusteriNufusu (nMusteriID int primary key, sBabaAdi text, sAnneAd
 create table tbAlisVeris (nAlisverisID int primary key, sFisTipi text, dteFaturaTarihi timestamp, nGirisCikis int, lFaturaNo text,
   nMusteriID int, sMagaza text, sKasiyerRumuzu text, sAdi text, sSoyadi text, lMalToplami numeric(18,4), lMalBedeli numeric(18,4),
   lMalIskontoTutari numeric(18,4), nDipIskontoYuzdesi numeric(18,4), lDipIskontoTutari numeric(18,4), nKargoKdvOrani numeric(18,4),
-  lKargoTutari numeric(18,4), lKargoKdvTutari numeric(18,4), nKdvOrani1 numeric(18,4), lKdvMatrahi1 numeric(18,4), lKdv1 numeric(18,4),
-  nKdvOrani2 numeric(18,4), lKdvMatrahi2 numeric(18,4), lKdv2 numeric(18,4), nKdvOrani3 numeric(18,4), lKdvMatrahi3 numeric(18,4),
-  lKdv3 numeric(18,4), nKdvOrani4 numeric(18,4), lKdvMatrahi4 numeric(18,4), lKdv4 numeric(18,4), lNetTutar numeric(18,4),
+  lKargoTutari numeric(18,4), lKargoKdvTutari numeric(18,4), nKdvOrani1 numeric(18,4), lKdv1 numeric(18,4), lKdvMatrahi1 numeric(18,4),
+  nKdvOrani2 numeric(18,4), lKdv2 numeric(18,4), lKdvMatrahi2 numeric(18,4), nKdvOrani3 numeric(18,4), lKdv3 numeric(18,4),
+  lKdvMatrahi3 numeric(18,4), nKdvOrani4 numeric(18,4), lKdv4 numeric(18,4), lKdvMatrahi4 numeric(18,4), lNetTutar numeric(18,4),
   lPesinat numeric(18,4), lVadeFarki numeric(18,4), lTaksitTutari numeric(18,4), nTaksitSayisi numeric(18,4), lPuan numeric(18,4),
   sAciklama text, lOdenen numeric(18,4), nOdemeDurumu int, nIadeDurumu int, sKasaKodu text, sKaydeden text, dteKayitTarihi timestamp,
   sYaziIle text);
