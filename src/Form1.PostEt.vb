@@ -2,7 +2,6 @@ Option Explicit On
 Imports System.Text
 Imports System.IO
 Imports System.Net
-Imports System.Windows.Forms
 Imports Newtonsoft.Json
 Imports System.Xml
 

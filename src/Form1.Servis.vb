@@ -1,9 +1,6 @@
 Option Compare Text
 
-Imports System.Data.SqlClient
-Imports System.IO.Ports
 Imports System.Xml
-Imports System.Net.Mail
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

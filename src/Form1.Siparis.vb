@@ -1,10 +1,6 @@
 Option Compare Text
 
-Imports System.Data.DataTable
-Imports System.Data.OleDb
 Imports System.Xml
-Imports Newtonsoft.Json
-Imports System.Data.DataSet
 Imports System.Data.SqlClient
 
 

@@ -1,6 +1,5 @@
 Option Compare Text
 
-Imports Newtonsoft.Json 'JSon .net kütüphanesi
 Imports System.Data.SqlClient
 Imports System.Xml
 

@@ -2,8 +2,6 @@ Option Compare Text
 
 Imports System.Data.SqlClient
 Imports System.Xml
-Imports Newtonsoft
-Imports Newtonsoft.Json
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
