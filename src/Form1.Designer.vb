@@ -66,7 +66,7 @@ Partial Class Form1
         Me.Label19 = New System.Windows.Forms.Label()
         Me.dteTarih = New System.Windows.Forms.DateTimePicker()
         Me.Label18 = New System.Windows.Forms.Label()
-        Me.txtOrdeCode = New System.Windows.Forms.TextBox()
+        Me.txtOrderCode = New System.Windows.Forms.TextBox()
         Me.btnOrderTransfered = New System.Windows.Forms.Button()
         Me.btnNebimAdd = New System.Windows.Forms.Button()
         Me.btnOrderList = New System.Windows.Forms.Button()
@@ -649,7 +649,7 @@ Partial Class Form1
         Me.TabPage4.Controls.Add(Me.Label19)
         Me.TabPage4.Controls.Add(Me.dteTarih)
         Me.TabPage4.Controls.Add(Me.Label18)
-        Me.TabPage4.Controls.Add(Me.txtOrdeCode)
+        Me.TabPage4.Controls.Add(Me.txtOrderCode)
         Me.TabPage4.Controls.Add(Me.btnOrderTransfered)
         Me.TabPage4.Controls.Add(Me.btnNebimAdd)
         Me.TabPage4.Controls.Add(Me.btnOrderList)
@@ -722,13 +722,13 @@ Partial Class Form1
         Me.Label18.TabIndex = 8
         Me.Label18.Text = "Sipariş Kodu "
         '
-        'txtOrdeCode
+        'txtOrderCode
         '
-        Me.txtOrdeCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtOrdeCode.Location = New System.Drawing.Point(529, 19)
-        Me.txtOrdeCode.Name = "txtOrdeCode"
-        Me.txtOrdeCode.Size = New System.Drawing.Size(87, 20)
-        Me.txtOrdeCode.TabIndex = 7
+        Me.txtOrderCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtOrderCode.Location = New System.Drawing.Point(529, 19)
+        Me.txtOrderCode.Name = "txtOrderCode"
+        Me.txtOrderCode.Size = New System.Drawing.Size(87, 20)
+        Me.txtOrderCode.TabIndex = 7
         '
         'btnOrderTransfered
         '

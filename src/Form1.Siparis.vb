@@ -45,7 +45,7 @@ Partial Public Class Form1
 
 #Region "ListeOrder"
 
-    Private Function setOrderTrasnfered(ByVal xdata As String)
+    Private Function setOrderTransferred(ByVal xdata As String)
         Dim PostSonuc As Boolean = False
         Dim xUrl As String = txtServisAdresi.Text & "order2/setTransferredStatus"
         Dim data As New Dictionary(Of String, Object)
@@ -62,7 +62,7 @@ Partial Public Class Form1
 
         Return PostSonuc
     End Function
-    Public Function OrderisTrasnfered(ByVal xorders As List(Of String))
+    Public Function OrderIsTransferred(ByVal xorders As List(Of String))
         Dim PostSonucu As Boolean = False
 
         Dim xdata As String = ""
@@ -79,14 +79,14 @@ Partial Public Class Form1
 
             Next
             xdata = xdata & "]"
-            setOrderTrasnfered(xdata)
+            setOrderTransferred(xdata)
 
             ' True means the list was posted; the service's answer is not read.
             PostSonucu = True
         End If
         Return PostSonucu
     End Function
-    Private Sub Button7_Click(sender As System.Object, e As System.EventArgs) Handles btnOrderTransfered.Click
+    Private Sub btnOrderTransfered_Click(sender As System.Object, e As System.EventArgs) Handles btnOrderTransfered.Click
         Dim xdata As String = ""
         For Each satir As DataGridViewRow In DataGridView2.SelectedRows
             ' With no rows selected, only "]" is posted.
@@ -99,12 +99,12 @@ Partial Public Class Form1
         Next
         xdata = xdata & "]"
 
-        setOrderTrasnfered(xdata)
-        DataGridView2.DataSource = getOrders(txtOrdeCode.Text, 1)
+        setOrderTransferred(xdata)
+        DataGridView2.DataSource = getOrders(txtOrderCode.Text, 1)
     End Sub
 
 
-    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles btnNebimAdd.Click
+    Private Sub btnNebimAdd_Click(sender As System.Object, e As System.EventArgs) Handles btnNebimAdd.Click
         addNebim(DataGridView2.SelectedRows)
     End Sub
     ''' <summary>
@@ -256,8 +256,8 @@ Partial Public Class Form1
             frmSwt.ShowDialog(Me)
         End If
 
-        If OrderisTrasnfered(transItem) = True Then
-            DataGridView2.DataSource = getOrders(txtOrdeCode.Text, 1)
+        If OrderIsTransferred(transItem) = True Then
+            DataGridView2.DataSource = getOrders(txtOrderCode.Text, 1)
         End If
     End Sub
 #End Region

@@ -31,7 +31,7 @@ Partial Public Class Form1
         dteTarih.Value = Now
     End Sub
   
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnNebimKaydet.Click
+    Private Sub btnNebimKaydet_Click(sender As Object, e As EventArgs) Handles btnNebimKaydet.Click
         SaveSetting(Application.ProductName, "Nebim", "Sunucu", txtNebimSunucu.Text)
         SaveSetting(Application.ProductName, "Nebim", "VeriTabani", txtNebimVT.Text)
         SaveSetting(Application.ProductName, "Nebim", "Kullanici", txtNebimKullanici.Text)
@@ -152,7 +152,7 @@ LBAsa:
         Return sonuc
     End Function
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btnStokListe.Click
+    Private Sub btnStokListe_Click(sender As Object, e As EventArgs) Handles btnStokListe.Click
         ServisLogin()
 
 
@@ -275,11 +275,11 @@ LBAsa:
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles btnSiteAdd.Click
+    Private Sub btnSiteAdd_Click(sender As Object, e As EventArgs) Handles btnSiteAdd.Click
         addproduct(DataGridView1.SelectedRows)
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles btnStokUpd.Click
+    Private Sub btnStokUpd_Click(sender As Object, e As EventArgs) Handles btnStokUpd.Click
         If updatestok(getMiktar()) = False Then
 
             MsgBox("Hata Oluştu Stok Miktarlari Güncellenemedi...")
@@ -403,8 +403,8 @@ LBAsa:
     End Sub
 
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles btnOrderList.Click
-        DataGridView2.DataSource = getOrders(txtOrdeCode.Text, 1)
+    Private Sub btnOrderList_Click(sender As Object, e As EventArgs) Handles btnOrderList.Click
+        DataGridView2.DataSource = getOrders(txtOrderCode.Text, 1)
     End Sub
 
 End Class

@@ -79,7 +79,7 @@ Partial Public Class Form1
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents numLimit As System.Windows.Forms.NumericUpDown
-    Friend WithEvents txtOrdeCode As System.Windows.Forms.TextBox
+    Friend WithEvents txtOrderCode As System.Windows.Forms.TextBox
     Friend WithEvents dteTarih As System.Windows.Forms.DateTimePicker
     Friend WithEvents txtOrderStatusID As System.Windows.Forms.TextBox
     Friend WithEvents Label20 As System.Windows.Forms.Label

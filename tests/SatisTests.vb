@@ -29,11 +29,11 @@ Public Class SatisTests
             Assert.DoesNotContain("TS1005", listed)
             Assert.DoesNotContain("TS1006", listed)
 
-            form.txtOrdeCode.Text = "TS1004"
+            form.txtOrderCode.Text = "TS1004"
             Click(form, form.btnOrderList)
             Assert.Equal({"TS1004"}, OrderCodes(form))
 
-            form.txtOrdeCode.Text = ""
+            form.txtOrderCode.Text = ""
             form.cbxTransfered.Checked = False
             Click(form, form.btnOrderList)
             Assert.Contains("TS1005", OrderCodes(form))
