@@ -52,18 +52,12 @@ Partial Public Class Form1
     Private Function SiteKodlari()
         ServisLogin()
         Dim yenidenGiris As Boolean = False
-donguMiktar:
-        Dim KodList As String = ""
-
-
-        Dim limi As Int64 = 0
-        Dim offs As Int64 = 0
-        Dim KodSayisi As Int64 = 0
-        Dim TSiteKod As Int64 = 0
-        Dim TSiteMik As Int64 = 0
+ilkSayfa:
+        Dim sayfaOncesiKodSayisi As Int64 = 0
+        Dim alinanKodSayisi As Int64 = 0
+        Dim toplamKodSayisi As Int64 = 0
         Dim limit As Int64 = CLng(numLimit.Value)
         Dim offset As Int64 = 0
-        Dim strRes As String
 
         Dim strAdress As String = txtServisAdresi.Text & "product/getProducts"
         Dim DataResults As Dictionary(Of String, Object)
@@ -73,8 +67,8 @@ donguMiktar:
 
         results = ""
 
-LBAsa:
-        KodSayisi = TSiteKod
+sonrakiSayfa:
+        sayfaOncesiKodSayisi = alinanKodSayisi
         DataResults = New Dictionary(Of String, Object) From {
       {"token", txtServisToken.Text},
       {"columns", "ProductCode"},
@@ -95,21 +89,21 @@ LBAsa:
                                 yenidenGiris = True
                                 txtServisToken.Text = ""
                                 ServisLogin()
-                                GoTo donguMiktar
+                                GoTo ilkSayfa
                             End If
                         Case "data"
                             Dim dNode As XmlNode
                             For Each dNode In subNode.ChildNodes
                                 If dNode.Name = "ProductCode" Then
                                     results &= IIf(Len(results) > 0, ",", "") & "'" & Replace(dNode.InnerText, "'", "''") & "'"
-                                    TSiteKod += 1
+                                    alinanKodSayisi += 1
                                 End If
                             Next
                         Case "summary"
                             Dim oNode As XmlNode
                             For Each oNode In subNode.ChildNodes
                                 If oNode.Name = "totalRecordCount" Then
-                                    TSiteMik = oNode.InnerText
+                                    toplamKodSayisi = oNode.InnerText
                                 End If
                             Next
                     End Select
@@ -118,9 +112,9 @@ LBAsa:
         Next
 
         ' Pages are asked for until the reported total is reached or a page brings no new code.
-        If TSiteKod < TSiteMik And TSiteKod > KodSayisi Then
+        If alinanKodSayisi < toplamKodSayisi And alinanKodSayisi > sayfaOncesiKodSayisi Then
             offset += limit
-            GoTo LBAsa
+            GoTo sonrakiSayfa
         End If
         Return results
     End Function
@@ -300,7 +294,6 @@ LBAsa:
         sqlCumle &= " from tbStok "
         sqlCumle &= " where trim(sModel)+trim(sRenk) in (" & IIf(kodlar = "", "''", kodlar) & ")"
         sqlCumle &= " order by sModel, sRenk"
-        dttbl = New DataTable
         dttbl = GDTable(sqlCumle, nebimconn)
         Return dttbl
     End Function
@@ -330,17 +323,16 @@ LBAsa:
 
         Dim strAdress As String
         Dim xDoc As XmlDocument
-        Dim urunStok As String = ""
         Dim stokAdres As String
         Dim DataSt As Dictionary(Of String, Object)
-        Dim kkrunkod As String = ""
+        Dim urunKodu As String = ""
         StokSayisi = 0
         If xtbl.Rows.Count = 0 Then Return sonuc
 
         For Each drw As DataRow In xtbl.Rows
 
-            If kkrunkod = "" Then
-                kkrunkod = RTrim(drw("sModel")) & RTrim(drw("sRenk"))
+            If urunKodu = "" Then
+                urunKodu = RTrim(drw("sModel")) & RTrim(drw("sRenk"))
             End If
             stokbilgileri &= IIf(stokbilgileri <> "", ",", "[")
             stokbilgileri &= "{"
@@ -348,16 +340,16 @@ LBAsa:
             stokbilgileri &= """Stock"": """ & IIf(IsDBNull(drw("Miktar")), 0, drw("Miktar")) & """"
             stokbilgileri &= "}"
 
-            If kkrunkod = RTrim(drw("sModel")) & RTrim(drw("sRenk")) Then
+            If urunKodu = RTrim(drw("sModel")) & RTrim(drw("sRenk")) Then
 
                 StokSayisi += IIf(IsDBNull(drw("Miktar")), 0, drw("Miktar"))
             Else 'Ürün kırıldı...
                 UrunBilgileri &= IIf(UrunBilgileri <> "", ",", "[")
                 UrunBilgileri &= "{"
-                UrunBilgileri &= """ProductCode"": """ & kkrunkod & ""","
+                UrunBilgileri &= """ProductCode"": """ & urunKodu & ""","
                 UrunBilgileri &= """Stock"": """ & StokSayisi & """"
                 UrunBilgileri &= "}"
-                kkrunkod = RTrim(drw("sModel")) & RTrim(drw("sRenk"))
+                urunKodu = RTrim(drw("sModel")) & RTrim(drw("sRenk"))
                 StokSayisi = IIf(IsDBNull(drw("Miktar")), 0, drw("Miktar"))
 
             End If
@@ -365,7 +357,7 @@ LBAsa:
         Next
         UrunBilgileri &= IIf(UrunBilgileri <> "", ",", "[")
         UrunBilgileri &= "{"
-        UrunBilgileri &= """ProductCode"": """ & kkrunkod & ""","
+        UrunBilgileri &= """ProductCode"": """ & urunKodu & ""","
         UrunBilgileri &= """Stock"": """ & StokSayisi & """"
         UrunBilgileri &= "}"
 
@@ -398,8 +390,7 @@ LBAsa:
     End Function
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
-        Dim dts As New DataTable
-        dts = getCustomerGroup()
+        getCustomerGroup()
     End Sub
 
 
