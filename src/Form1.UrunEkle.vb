@@ -11,11 +11,10 @@ Partial Public Class Form1
         Dim addproductUrl As String = txtServisAdresi.Text & "product/createProducts"
         Dim postData As New Dictionary(Of String, Object)()
         postData.Add("token", txtServisToken.Text)
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim prdts As String = ""
         Dim doc As New XmlDocument
         Dim subprdts As String = ""
-        dt = New DataTable
         dt = getCustomerGroup()
         Dim MusteriGrupKodlari As String = ""
         Dim altUrunStr As String = ""
@@ -39,15 +38,15 @@ Partial Public Class Form1
         Next
         For Each xrow As DataGridViewRow In xrows
 
-            Dim xdt As New DataTable
-            Dim constr As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
+            Dim xdt As DataTable
+            Dim nebimconn As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
             Dim sqlstng As String = ""
             sqlstng &= " select sBeden, "
             sqlstng &= " (select top 1 sBarkod from tbStokBarkodu where tbStokBarkodu.nStokID=tbStok.nStokID) Barkod, "
             sqlstng &= " (select sum(lGirisMiktar1)-sum(lCikisMiktar1) "
             sqlstng &= " from tbStokFisiDetayi where tbStokfisiDetayi.nStokID=tbStok.nStokID and sDepo in (" & txtDepo.Text & ")) as Miktar"
             sqlstng &= " from tbStok where sKodu like '" & Replace(RTrim(xrow.Cells("sModel").Value) & RTrim(xrow.Cells("srenk").Value), "'", "''") & "%'"
-            xdt = GDTable(sqlstng, constr, "dmy")
+            xdt = GDTable(sqlstng, nebimconn, "dmy")
             Dim stkmik As Long = 0
 
             altUrunStr = Replace(altUrunStr, "stokkodu", RTrim(xrow.Cells("sModel").Value) & RTrim(xrow.Cells("srenk").Value))
@@ -71,23 +70,22 @@ Partial Public Class Form1
             Next
 
             ' Related Products
-            Dim paggx As New DataTable
-            paggx = GDTable("select distinct sRenk from tbStok where sModel = '" & Replace(RTrim(xrow.Cells("sModel").Value), "'", "''") & "'", constr, "dmy")
+            Dim renkler As DataTable
+            renkler = GDTable("select distinct sRenk from tbStok where sModel = '" & Replace(RTrim(xrow.Cells("sModel").Value), "'", "''") & "'", nebimconn, "dmy")
             Dim relatedstr As String = ""
-            For Each colorRow As DataRow In paggx.Rows
+            For Each colorRow As DataRow In renkler.Rows
                 relatedstr &= IIf(relatedstr <> "", "|", "") & RTrim(xrow.Cells("sModel").Value) & RTrim(colorRow("srenk"))
             Next
             xrow.Cells("sUzunNot").Value = Replace(Replace(IIf(IsDBNull(xrow.Cells("sUzunNot").Value), "", xrow.Cells("sUzunNot").Value), vbLf, ""), vbCr, "")
-            Dim tx2() As String = Split(IIf(IsDBNull(xrow.Cells("sUzunNot").Value), "", xrow.Cells("sUzunNot").Value), ";")
+            Dim notParcalari() As String = Split(IIf(IsDBNull(xrow.Cells("sUzunNot").Value), "", xrow.Cells("sUzunNot").Value), ";")
             Dim aciklama2 As String = ""
             Dim aciklama1 As String = ""
-            If tx2.Length > 1 Then
-                aciklama2 = tx2(1) : aciklama1 = tx2(0)
+            If notParcalari.Length > 1 Then
+                aciklama2 = notParcalari(1) : aciklama1 = notParcalari(0)
             Else
-                aciklama1 = tx2(0)
+                aciklama1 = notParcalari(0)
             End If
             prdts &= IIf(prdts <> "", ",", "[") & "{"
-            Dim vsss = xrow.Cells(11).OwningColumn.DataPropertyName
 
             prdts &= """ProductCode"": """ & RTrim(xrow.Cells("sModel").Value) & RTrim(xrow.Cells("srenk").Value) & ""","
             prdts &= """ProductName"": """ & Replace(RTrim(xrow.Cells("stokAciklama1").Value) & " - " & RTrim(xrow.Cells("sRenkAdi").Value), """", "'") & ""","
@@ -168,19 +166,19 @@ Partial Public Class Form1
         If result = True Then
             result = addsubproduct(subprdts) And addcustomergroupprice(indirimStr)
 
-            Dim cnsa As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
+            Dim nebimconn As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
             For Each xrow As DataGridViewRow In xrows
-                Dim rindt As DataTable = GDTable("select distinct rtrim(sModel)+rtrim(sRenk) from tbStok where sModel='" & Replace(CStr(xrow.Cells("sModel").Value), "'", "''") & "'", cnsa, "dmy")
-                For Each rinr As DataRow In rindt.Rows
-                    Dim relatedprdsdt As DataTable = GDTable("select distinct rtrim(sModel)+rtrim(sRenk) from tbStok where sModel='" & Replace(CStr(xrow.Cells("sModel").Value), "'", "''") & "' and  rtrim(sModel)+rtrim(sRenk)<>'" & Replace(rinr(0).ToString(), "'", "''") & "'", cnsa, "dmy")
-                    Dim relaterdstring As List(Of String) = New List(Of String)
+                Dim renkKodlari As DataTable = GDTable("select distinct rtrim(sModel)+rtrim(sRenk) from tbStok where sModel='" & Replace(CStr(xrow.Cells("sModel").Value), "'", "''") & "'", nebimconn, "dmy")
+                For Each renkKodu As DataRow In renkKodlari.Rows
+                    Dim relatedprdsdt As DataTable = GDTable("select distinct rtrim(sModel)+rtrim(sRenk) from tbStok where sModel='" & Replace(CStr(xrow.Cells("sModel").Value), "'", "''") & "' and  rtrim(sModel)+rtrim(sRenk)<>'" & Replace(renkKodu(0).ToString(), "'", "''") & "'", nebimconn, "dmy")
+                    Dim relatedCodes As List(Of String) = New List(Of String)
                     For Each rrow As DataRow In relatedprdsdt.Rows
-                        If rrow(0) <> rinr(0) Then
-                            relaterdstring.Add(rrow(0))
+                        If rrow(0) <> renkKodu(0) Then
+                            relatedCodes.Add(rrow(0))
                         End If
 
                     Next
-                    relatedproduct(rinr(0), relaterdstring)
+                    relatedproduct(renkKodu(0), relatedCodes)
                 Next
 
             Next
