@@ -48,7 +48,6 @@ Partial Public Class Form1
         ' current token text is returned unchanged.
         If TokenGecerlimi() = False Then
             Dim url As String = txtServisAdresi.Text & "auth/login/" & txtServisKullanici.Text
-            Dim comment As String = ""
             Dim parameters As Dictionary(Of String, Object) = New Dictionary(Of String, Object)()
             parameters.Add("pass", txtServisParola.Text)
             Dim xmldoc As New XmlDocument
