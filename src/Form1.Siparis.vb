@@ -63,7 +63,7 @@ Partial Public Class Form1
         Return PostSonuc
     End Function
     Public Function OrderIsTransferred(ByVal xorders As List(Of String))
-        Dim PostSonucu As Boolean = False
+        Dim gonderildi As Boolean = False
 
         Dim xdata As String = ""
         ' An empty list posts nothing and returns False, so the grid is not reloaded.
@@ -82,9 +82,9 @@ Partial Public Class Form1
             setOrderTransferred(xdata)
 
             ' True means the list was posted; the service's answer is not read.
-            PostSonucu = True
+            gonderildi = True
         End If
-        Return PostSonucu
+        Return gonderildi
     End Function
     Private Sub btnOrderTransfered_Click(sender As System.Object, e As System.EventArgs) Handles btnOrderTransfered.Click
         Dim xdata As String = ""
@@ -112,10 +112,10 @@ Partial Public Class Form1
     ''' a space before the suffix: "ABCDEFGHIJ1234" with "M" gives "ABCDEFGHIJ1234 M", while "AB12"
     ''' with "M" gives "AB12M".
     ''' </summary>
-    Public Function StokKoduCevir(ByVal xproductcode As String, ByVal xpropert1 As Object, ByVal xproperty2 As Object) As String
+    Public Function StokKoduCevir(ByVal xproductcode As String, ByVal xproperty1 As Object, ByVal xproperty2 As Object) As String
         Dim xdeger As String = ""
-        If IsDBNull(xpropert1) Then
-            xpropert1 = ""
+        If IsDBNull(xproperty1) Then
+            xproperty1 = ""
         End If
         If IsDBNull(xproperty2) Then
             xproperty2 = ""
@@ -125,10 +125,10 @@ Partial Public Class Form1
             xproperty2 = "std"
         End If
         If xproperty2 = "" Then
-            xproperty2 = xpropert1
+            xproperty2 = xproperty1
         End If
         ' The shipping code keeps an empty suffix, so it comes back as plain "KARGOBEDELI1".
-        If xpropert1 = "" And xproperty2 = "" And xproductcode <> "KARGOBEDELI1" Then
+        If xproperty1 = "" And xproperty2 = "" And xproductcode <> "KARGOBEDELI1" Then
             xproperty2 = "std"
         End If
 
@@ -138,35 +138,35 @@ Partial Public Class Form1
     End Function
     Private Sub addNebim(ByVal xSelectedRows As DataGridViewSelectedRowCollection)
 
-        Dim XsonucNo As String
-        Dim XstokNo As String
+        Dim alisVerisNo As String
+        Dim stokKodu As String
 
 
-        Dim stokdegerleriDataTable As New DataTable
-        Dim satirdata As DataRow
+        Dim hataTablosu As New DataTable
+        Dim hataSatiri As DataRow
 
 
         Dim transItem As New List(Of String)
 
 
-        stokdegerleriDataTable.Columns.Add("Islem")
-        stokdegerleriDataTable.Columns.Add("Kodu")
-        stokdegerleriDataTable.Columns.Add("Aciklamasi")
+        hataTablosu.Columns.Add("Islem")
+        hataTablosu.Columns.Add("Kodu")
+        hataTablosu.Columns.Add("Aciklamasi")
 
 
-        For Each row As DataGridViewRow In DataGridView2.SelectedRows
+        For Each row As DataGridViewRow In xSelectedRows
 
 
-            Dim dsData As New DataSet
+            Dim dsData As DataSet
             ' The order is fetched again by code so its detail lines are available.
-            dsData = getOrders(row.Cells("OrderCode").Value, "2")
+            dsData = getOrders(row.Cells("OrderCode").Value, 2)
 
 
-            XsonucNo = ""
-            Dim Nebimcon As SqlClient.SqlConnection
-            Nebimcon = New SqlClient.SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
-            Dim ddata As New DataTable
-            Dim OnayTrue As Boolean = True
+            alisVerisNo = ""
+            Dim Nebimcon As SqlConnection
+            Nebimcon = New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
+            Dim ddata As DataTable
+            Dim onay As Boolean = True
 
 
 
@@ -176,37 +176,36 @@ Partial Public Class Form1
             ddata = GDTable("select sOdemeSekli from tbOdemeSekli where rtrim(sAciklama)='" & odemeAciklama.Replace("'", "''") & "'", Nebimcon, "dmy")
             If ddata.Rows.Count = 0 Then
 
-                satirdata = stokdegerleriDataTable.NewRow()
+                hataSatiri = hataTablosu.NewRow()
 
-                satirdata("Islem") = row.Cells("OrderCode").Value
-                satirdata("Kodu") = odemeAciklama
-                satirdata("Aciklamasi") = "Odeme Şekli Nebim Sisteminde bulunamadi"
-                stokdegerleriDataTable.Rows.Add(satirdata)
+                hataSatiri("Islem") = row.Cells("OrderCode").Value
+                hataSatiri("Kodu") = odemeAciklama
+                hataSatiri("Aciklamasi") = "Odeme Şekli Nebim Sisteminde bulunamadi"
+                hataTablosu.Rows.Add(hataSatiri)
 
-                OnayTrue = False
+                onay = False
             End If
 
             ' Every line is checked even after a miss, so all missing codes for an order are
             ' listed at once.
             For Each satir As DataRow In dsData.Tables("OrderDetails").Rows
 
-                ddata = New DataTable
-                XstokNo = StokKoduCevir(satir("ProductCode"), satir("Property1"), satir("Property2"))
+                stokKodu = StokKoduCevir(satir("ProductCode"), satir("Property1"), satir("Property2"))
 
 
-                ddata = GDTable("select nstokID from tbStok where sKodu='" & XstokNo.Replace("'", "''") & "'", Nebimcon, "dmy")
+                ddata = GDTable("select nstokID from tbStok where sKodu='" & stokKodu.Replace("'", "''") & "'", Nebimcon, "dmy")
 
                 If ddata.Rows.Count = 0 Then
 
-                    satirdata = stokdegerleriDataTable.NewRow()
+                    hataSatiri = hataTablosu.NewRow()
 
-                    satirdata("Islem") = row.Cells("OrderCode").Value
-                    satirdata("Kodu") = satir("ProductCode") & satir("Property2")
-                    satirdata("Aciklamasi") = satir("ProductName") & " Stok Nebim Sisteminde bulunamadi"
-                    stokdegerleriDataTable.Rows.Add(satirdata)
+                    hataSatiri("Islem") = row.Cells("OrderCode").Value
+                    hataSatiri("Kodu") = satir("ProductCode") & satir("Property2")
+                    hataSatiri("Aciklamasi") = satir("ProductName") & " Stok Nebim Sisteminde bulunamadi"
+                    hataTablosu.Rows.Add(hataSatiri)
 
 
-                    OnayTrue = False
+                    onay = False
 
 
                 End If
@@ -215,32 +214,32 @@ Partial Public Class Form1
 
             ' Only orders whose payment type and every stock code matched are written. Customer
             ' goes first, then the sale, whose returned number links the stock lines and payment.
-            If OnayTrue = True Then
+            If onay = True Then
 
                 addtbMusteri(dsData.Tables("data").Rows(0))
-                XsonucNo = addtbAlisVeris(dsData.Tables("data").Rows(0), dsData.Tables("OrderDetails"))
+                alisVerisNo = addtbAlisVeris(dsData.Tables("data").Rows(0), dsData.Tables("OrderDetails"))
 
                 ' The shipping row is added after the stock check and the sale-header call, so
                 ' only the stock lines and later steps see it.
                 If dsData.Tables("data").Rows(0)("CargoChargeWithVat") > 0 Then
-                    Dim Kargodata As DataRow
+                    Dim kargoSatiri As DataRow
 
-                    Kargodata = dsData.Tables("OrderDetails").NewRow
-                    Kargodata("ProductCode") = "KARGOBEDELI1"
-                    Kargodata("Quantity") = "1"
-                    Kargodata("SellingPriceWithoutDiscount") = dsData.Tables("data").Rows(0)("CargoChargeWithoutVat")
-                    Kargodata("SellingPriceWithoutVat") = dsData.Tables("data").Rows(0)("CargoChargeWithoutVat")
-                    Kargodata("SellingPrice") = dsData.Tables("data").Rows(0)("CargoChargeWithVat")
-                    Kargodata("Vat") = dsData.Tables("data").Rows(0)("CargoVatPercent")
-                    Kargodata("Property2") = ""
-                    Kargodata("Property1") = ""
+                    kargoSatiri = dsData.Tables("OrderDetails").NewRow
+                    kargoSatiri("ProductCode") = "KARGOBEDELI1"
+                    kargoSatiri("Quantity") = "1"
+                    kargoSatiri("SellingPriceWithoutDiscount") = dsData.Tables("data").Rows(0)("CargoChargeWithoutVat")
+                    kargoSatiri("SellingPriceWithoutVat") = dsData.Tables("data").Rows(0)("CargoChargeWithoutVat")
+                    kargoSatiri("SellingPrice") = dsData.Tables("data").Rows(0)("CargoChargeWithVat")
+                    kargoSatiri("Vat") = dsData.Tables("data").Rows(0)("CargoVatPercent")
+                    kargoSatiri("Property2") = ""
+                    kargoSatiri("Property1") = ""
 
-                    dsData.Tables("OrderDetails").Rows.Add(Kargodata)
+                    dsData.Tables("OrderDetails").Rows.Add(kargoSatiri)
 
                 End If
 
-                addtbStokFisiDetayi(dsData.Tables("data").Rows(0), dsData.Tables("OrderDetails"), XsonucNo)
-                addtbOdeme(dsData.Tables("data").Rows(0), XsonucNo)
+                addtbStokFisiDetayi(dsData.Tables("data").Rows(0), dsData.Tables("OrderDetails"), alisVerisNo)
+                addtbOdeme(dsData.Tables("data").Rows(0), alisVerisNo)
 
                 ' Only orders actually written here are marked transferred.
                 transItem.Add(dsData.Tables("data").Rows(0)("OrderId"))
@@ -250,10 +249,10 @@ Partial Public Class Form1
         Next
 
         ' Problems are shown only after every selected order has been tried.
-        If stokdegerleriDataTable.Rows.Count > 0 Then
-            Dim frmSwt As New frmHata
-            frmSwt.dgvHata.DataSource = stokdegerleriDataTable
-            frmSwt.ShowDialog(Me)
+        If hataTablosu.Rows.Count > 0 Then
+            Dim hataFormu As New frmHata
+            hataFormu.dgvHata.DataSource = hataTablosu
+            hataFormu.ShowDialog(Me)
         End If
 
         If OrderIsTransferred(transItem) = True Then
