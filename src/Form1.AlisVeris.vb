@@ -12,10 +12,10 @@ Partial Public Class Form1
 
         Dim nebimConnection As New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text & "")
         Dim nStokFisiID As String
-        Dim kdvTutari_ As Decimal
+        Dim kdvTutari As Decimal
         Dim KDVOrani As Double
         Dim sKodu As String
-        For Each ROW_ As DataRow In xDet.Rows
+        For Each satir As DataRow In xDet.Rows
 
 
             nStokFisiID = ""
@@ -26,56 +26,56 @@ Partial Public Class Form1
             nStokFisiID = GDCell(nStokFisiID, nebimConnection)
 
             Dim xSql As String = ""
-            sKodu = StokKoduCevir(ROW_("ProductCode"), ROW_("Property1"), ROW_("Property2"))
+            sKodu = StokKoduCevir(satir("ProductCode"), satir("Property1"), satir("Property2"))
 
             xSql = xSql & " INSERT INTO tbStokFisiDetayi "
             xSql = xSql & " VALUES( "
             xSql = xSql & "'" & nStokFisiID & "'"
-            xSql = xSql & ",(select nStokID from tbStok where sKodu='" & SqlMetni(sKodu) & "')"
-            xSql = xSql & ",convert (char(10),'" & SqlMetni(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
+            xSql = xSql & ",(select nStokID from tbStok where sKodu='" & EscapeSql(sKodu) & "')"
+            xSql = xSql & ",convert (char(10),'" & EscapeSql(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
             xSql = xSql & ",0"
-            xSql = xSql & ",(select nMusteriID from tbMusteri where lKodu='" & SqlMetni(xdata("CustomerId")) & "')"
+            xSql = xSql & ",(select nMusteriID from tbMusteri where lKodu='" & EscapeSql(xdata("CustomerId")) & "')"
             xSql = xSql & ",'P'"
-            xSql = xSql & ",convert (char(10),'" & SqlMetni(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
-            xSql = xSql & ",'" & SqlMetni(xdata("OrderID")) & "'"
+            xSql = xSql & ",convert (char(10),'" & EscapeSql(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
+            xSql = xSql & ",'" & EscapeSql(xdata("OrderID")) & "'"
             xSql = xSql & ",3"
-            xSql = xSql & ",'" & SqlMetni(txtMagazaKodu.Text) & "'"
+            xSql = xSql & ",'" & EscapeSql(txtMagazaKodu.Text) & "'"
             xSql = xSql & ",0"
             xSql = xSql & ",'P'"
-            xSql = xSql & ",'" & SqlMetni(txtKasiyerKodu.Text) & "'"
+            xSql = xSql & ",'" & EscapeSql(txtKasiyerKodu.Text) & "'"
             xSql = xSql & ",''"
             xSql = xSql & ",''"
-            xSql = xSql & ",convert (char(10),'" & SqlMetni(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
+            xSql = xSql & ",convert (char(10),'" & EscapeSql(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
             xSql = xSql & ",0"
             xSql = xSql & ",0"
             xSql = xSql & ",0"
             xSql = xSql & ",0"
             xSql = xSql & ",0"
-            xSql = xSql & ",'" & SqlMetni(ROW_("Quantity")) & "'"
+            xSql = xSql & ",'" & EscapeSql(satir("Quantity")) & "'"
             xSql = xSql & ",'0'"
 
-            kdvTutari_ = ROW_("SellingPriceWithoutDiscount") - IIf(IsDBNull(ROW_("SellingPriceWithoutVat")), 0, ROW_("SellingPriceWithoutVat"))
-            KDVOrani = IIf(kdvTutari_ > 0, (kdvTutari_ / (ROW_("SellingPriceWithoutDiscount") - kdvTutari_)) * 100, 0)
+            kdvTutari = satir("SellingPriceWithoutDiscount") - IIf(IsDBNull(satir("SellingPriceWithoutVat")), 0, satir("SellingPriceWithoutVat"))
+            KDVOrani = IIf(kdvTutari > 0, (kdvTutari / (satir("SellingPriceWithoutDiscount") - kdvTutari)) * 100, 0)
             KDVOrani = IIf(KDVOrani > 99.99, 99.99, KDVOrani)
-            xSql = xSql & ",'" & (ROW_("SellingPriceWithoutDiscount") - kdvTutari_) / ROW_("Quantity") & "'"
-            xSql = xSql & ",'" & ROW_("SellingPriceWithoutDiscount") - kdvTutari_ & "'"
+            xSql = xSql & ",'" & (satir("SellingPriceWithoutDiscount") - kdvTutari) / satir("Quantity") & "'"
+            xSql = xSql & ",'" & satir("SellingPriceWithoutDiscount") - kdvTutari & "'"
             xSql = xSql & ",''"
-            xSql = xSql & ",'" & (ROW_("SellingPrice") + kdvTutari_) / ROW_("Quantity") & "'"
-            xSql = xSql & ",'" & ROW_("SellingPrice") + kdvTutari_ & "'"
+            xSql = xSql & ",'" & (satir("SellingPrice") + kdvTutari) / satir("Quantity") & "'"
+            xSql = xSql & ",'" & satir("SellingPrice") + kdvTutari & "'"
             xSql = xSql & ",0"
             xSql = xSql & ",0"
             xSql = xSql & ",0"
             xSql = xSql & ",'" & KDVOrani & "'"
-            xSql = xSql & ",'" & kdvTutari_ & "'"
+            xSql = xSql & ",'" & kdvTutari & "'"
             xSql = xSql & ",''"
             xSql = xSql & ",0"
             xSql = xSql & ",Null"
             xSql = xSql & ",0"
             xSql = xSql & ",Null"
             xSql = xSql & ",null"
-            xSql = xSql & ",'" & SqlMetni(ROW_("Vat")) & "'"
+            xSql = xSql & ",'" & EscapeSql(satir("Vat")) & "'"
             xSql = xSql & ",0"
-            xSql = xSql & ",'" & SqlMetni(sKodu) & "'"
+            xSql = xSql & ",'" & EscapeSql(sKodu) & "'"
             xSql = xSql & ",'1'"
             xSql = xSql & ",0"
             xSql = xSql & ",'sa'"
@@ -115,9 +115,9 @@ Partial Public Class Form1
         Dim nFaturaAlisVerisID As String
 
         Dim MalToplami As Decimal = 0
-        Dim KDVsiz As Decimal = 0
-        Dim KDVsiz1 As Decimal = 0
-        Dim KDVsiz2 As Decimal = 0
+        Dim KDVOrani As Decimal = 0
+        Dim KDVOrani1 As Decimal = 0
+        Dim KDVOrani2 As Decimal = 0
         Dim KDVTutari As Decimal = 0
         Dim KDVTutari1 As Decimal = 0
         Dim KDVTutari2 As Decimal = 0
@@ -129,38 +129,38 @@ Partial Public Class Form1
 
             MalToplami = MalToplami + rw("Quantity")
 
-            If KDVsiz = 0 Then
-                KDVsiz = rw("Vat")
+            If KDVOrani = 0 Then
+                KDVOrani = rw("Vat")
             End If
 
-            If KDVsiz <> rw("Vat") Then
-                If KDVsiz1 = 0 Then
-                    KDVsiz1 = rw("Vat")
+            If KDVOrani <> rw("Vat") Then
+                If KDVOrani1 = 0 Then
+                    KDVOrani1 = rw("Vat")
                 End If
-                If KDVsiz1 <> rw("Vat") Then
-                    If KDVsiz2 = 0 Then
-                        KDVsiz2 = rw("Vat")
+                If KDVOrani1 <> rw("Vat") Then
+                    If KDVOrani2 = 0 Then
+                        KDVOrani2 = rw("Vat")
                     End If
                 End If
             End If
 
             Select Case rw("Vat")
 
-                Case KDVsiz
+                Case KDVOrani
 
                     If IIf(IsDBNull(rw("SellingPriceWithoutVat")), 0, rw("SellingPriceWithoutVat")) > 0 Then
                         KDVTutari = KDVTutari + (rw("SellingPriceWithoutDiscount") - rw("SellingPriceWithoutVat"))
                         KDVsizToplam = KDVsizToplam + rw("SellingPriceWithoutVat")
                     End If
 
-                Case KDVsiz1
+                Case KDVOrani1
 
                     If IIf(IsDBNull(rw("SellingPriceWithoutVat")), 0, rw("SellingPriceWithoutVat")) > 0 Then
                         KDVTutari1 = KDVTutari1 + (rw("SellingPriceWithoutDiscount") - rw("SellingPriceWithoutVat"))
                         KDVsizToplam1 = KDVsizToplam1 + rw("SellingPriceWithoutVat")
                     End If
 
-                Case KDVsiz2
+                Case KDVOrani2
 
                     If IIf(IsDBNull(rw("SellingPriceWithoutVat")), 0, rw("SellingPriceWithoutVat")) > 0 Then
                         KDVTutari2 = KDVTutari2 + (rw("SellingPriceWithoutDiscount") - rw("SellingPriceWithoutVat"))
@@ -175,9 +175,9 @@ Partial Public Class Form1
 
         Dim xSql As String
         xSql = ""
-        xSql = xSql & " update tbAVSiraNo set nSonID = nSonID + 1 where nSiraIndex = 1 and sDepo = '" + SqlMetni(txtMagazaKodu.Text) + "' "
+        xSql = xSql & " update tbAVSiraNo set nSonID = nSonID + 1 where nSiraIndex = 1 and sDepo = '" + EscapeSql(txtMagazaKodu.Text) + "' "
         xSql = xSql & vbCr
-        xSql = xSql & " select nSonID from tbAVSiraNo Where nSiraIndex = 1 and sDepo = '" + SqlMetni(txtMagazaKodu.Text) + "' "
+        xSql = xSql & " select nSonID from tbAVSiraNo Where nSiraIndex = 1 and sDepo = '" + EscapeSql(txtMagazaKodu.Text) + "' "
         nFaturaAlisVerisID = GDCell(xSql, nebimConnection)
 
         Dim xSql1 As String
@@ -186,45 +186,45 @@ Partial Public Class Form1
         xSql1 = xSql1 & " VALUES ("
         xSql1 = xSql1 & "'" & nFaturaAlisVerisID & "'"
         xSql1 = xSql1 & ",'P'"
-        xSql1 = xSql1 & ",convert (char(10),'" & SqlMetni(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
+        xSql1 = xSql1 & ",convert (char(10),'" & EscapeSql(Mid(xdata("OrderDate"), 1, 10)) & "' , 103)"
         xSql1 = xSql1 & ",'3'"
-        xSql1 = xSql1 & ",'" & SqlMetni(xdata("OrderID")) & "'"
-        xSql1 = xSql1 & ",(select nMusteriID from tbMusteri where lKodu='" & SqlMetni(xdata("CustomerId")) & "')"
-        xSql1 = xSql1 & ",'" & SqlMetni(txtMagazaKodu.Text) & "'"
-        xSql1 = xSql1 & ",'" & SqlMetni(txtKasiyerKodu.Text) & "'"
-        xSql1 = xSql1 & ",'" & xdata("CustomerName").ToString().Replace("'", "''") & "'"
-        xSql1 = xSql1 & ",'" & xdata("CustomerName").ToString().Replace("'", "''") & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(xdata("OrderID")) & "'"
+        xSql1 = xSql1 & ",(select nMusteriID from tbMusteri where lKodu='" & EscapeSql(xdata("CustomerId")) & "')"
+        xSql1 = xSql1 & ",'" & EscapeSql(txtMagazaKodu.Text) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(txtKasiyerKodu.Text) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(xdata("CustomerName")) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(xdata("CustomerName")) & "'"
         xSql1 = xSql1 & ",'" & MalToplami & "'"
-        xSql1 = xSql1 & ",'" & SqlMetni(Val(xdata("OrderTotalPrice")) + Val(xdata("VoucherDiscountValue"))) & "'"
-        xSql1 = xSql1 & ",'" & SqlMetni(IIf(xdata("VoucherDiscountValue") = "", 0, xdata("VoucherDiscountValue"))) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(Val(xdata("OrderTotalPrice")) + Val(xdata("VoucherDiscountValue"))) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(IIf(xdata("VoucherDiscountValue") = "", 0, xdata("VoucherDiscountValue"))) & "'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
-        xSql1 = xSql1 & ",'" & SqlMetni(IIf(xdata("CargoChargeWithVat") > 0, xdata("CargoVatPercent"), 0)) & "'"
-        xSql1 = xSql1 & ",'" & SqlMetni(IIf(xdata("CargoChargeWithVat") > 0, xdata("CargoChargeWithoutVat"), 0)) & "'"
-        xSql1 = xSql1 & ",'" & SqlMetni(IIf(xdata("CargoChargeWithVat") > 0, xdata("CargoChargeWithVat") - xdata("CargoChargeWithoutVat"), 0)) & "'"
-        xSql1 = xSql1 & ",'" & KDVsiz & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(IIf(xdata("CargoChargeWithVat") > 0, xdata("CargoVatPercent"), 0)) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(IIf(xdata("CargoChargeWithVat") > 0, xdata("CargoChargeWithoutVat"), 0)) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(IIf(xdata("CargoChargeWithVat") > 0, xdata("CargoChargeWithVat") - xdata("CargoChargeWithoutVat"), 0)) & "'"
+        xSql1 = xSql1 & ",'" & KDVOrani & "'"
         xSql1 = xSql1 & ",'" & KDVTutari & "'"
         xSql1 = xSql1 & ",'" & KDVsizToplam & "'"
-        xSql1 = xSql1 & ",'" & KDVsiz1 & "'"
+        xSql1 = xSql1 & ",'" & KDVOrani1 & "'"
         xSql1 = xSql1 & ",'" & KDVTutari1 & "'"
         xSql1 = xSql1 & ",'" & KDVsizToplam1 & "'"
-        xSql1 = xSql1 & ",'" & KDVsiz2 & "'"
+        xSql1 = xSql1 & ",'" & KDVOrani2 & "'"
         xSql1 = xSql1 & ",'" & KDVTutari2 & "'"
         xSql1 = xSql1 & ",'" & KDVsizToplam2 & "'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
-        xSql1 = xSql1 & ",'" & SqlMetni(xdata("OrderTotalPrice")) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(xdata("OrderTotalPrice")) & "'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",'0'"
         xSql1 = xSql1 & ",''"
-        xSql1 = xSql1 & ",'" & SqlMetni(xdata("OrderTotalPrice")) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(xdata("OrderTotalPrice")) & "'"
         xSql1 = xSql1 & ",'1'"
         xSql1 = xSql1 & ",'0'"
-        xSql1 = xSql1 & ",'" & SqlMetni(txtKasaKodu.Text) & "'"
+        xSql1 = xSql1 & ",'" & EscapeSql(txtKasaKodu.Text) & "'"
         xSql1 = xSql1 & ",'sa'"
         xSql1 = xSql1 & ",getdate()"
         xSql1 = xSql1 & ",'" & SayiYazi.yaziyacevir(xdata("OrderTotalPrice")) & "'"
@@ -235,10 +235,6 @@ Partial Public Class Form1
     End Function
 
 #End Region
-
-    Private Shared Function SqlMetni(ByVal deger As Object) As String
-        Return (deger & "").Replace("'", "''")
-    End Function
 
     Public Shared Function GDCell(ByVal sqlCumle As String, ByVal connection As SqlConnection) As String
         Dim gdt As DataTable = GDTable(sqlCumle, connection, "dmy")

@@ -6,11 +6,11 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Doubles single quotes so the value can sit inside a '...' SQL literal. Convert.ToString
+    ''' Doubles single quotes so the value can sit inside a '...' SQL literal. Joining with ""
     ''' turns Nothing or DBNull into an empty string.
     ''' </summary>
     Private Function EscapeSql(value As Object) As String
-        Return Convert.ToString(value).Replace("'", "''")
+        Return (value & "").Replace("'", "''")
     End Function
 
     ''' <summary>
@@ -21,7 +21,7 @@ Partial Public Class Form1
 
         Dim cn As SqlConnection
         Dim xSQL As String
-        Dim rs As DataTable = New DataTable
+        Dim rs As DataTable
         cn = New SqlConnection("Server=" & txtNebimSunucu.Text & ";Database=" & txtNebimVT.Text & " ;User Id=" & txtNebimKullanici.Text & ";Password=" & txtNebimParola.Text)
         rs = GDTable("select * from tbMusteri where lkodu='" & EscapeSql(xdata("CustomerId")) & "'", cn, "dmy")
 
