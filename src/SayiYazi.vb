@@ -11,7 +11,6 @@ Module SayiYazi
         Dim birler(10) As String
         Dim onlar(13) As String
         Dim gelen(13) As String
-        Dim di As Integer
 
         sonuc = " # SIFIR TL, "
 
@@ -35,8 +34,6 @@ Module SayiYazi
         onlar(7) = " YETMİŞ"
         onlar(8) = " SEKSEN"
         onlar(9) = " DOKSAN"
-
-        di = 0
 
         ' gelen is 1-based: gelen(1) is the leftmost digit. onlar(0) is never set, so a zero tens
         ' digit adds nothing.
