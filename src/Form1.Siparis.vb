@@ -173,7 +173,7 @@ Partial Public Class Form1
             ' Matches the payment type on its trimmed description, the one that addtbOdeme records:
             ' card payments go to "PAYU KREDİ KARTI", others to the Bank text. Quotes are doubled for SQL.
             Dim odemeAciklama As String = Convert.ToString(IIf(row.Cells("PaymentType").Value = "Kredi Kartı", "PAYU KREDİ KARTI", row.Cells("Bank").Value))
-            ddata = GDTable("select sOdemeSekli from tbOdemeSekli where rtrim(sAciklama)='" & odemeAciklama.Replace("'", "''") & "'", Nebimcon, "dmy")
+            ddata = GDTable("select sOdemeSekli from tbOdemeSekli where rtrim(sAciklama)='" & EscapeSql(odemeAciklama) & "'", Nebimcon, "dmy")
             If ddata.Rows.Count = 0 Then
 
                 hataSatiri = hataTablosu.NewRow()
@@ -193,7 +193,7 @@ Partial Public Class Form1
                 stokKodu = StokKoduCevir(satir("ProductCode"), satir("Property1"), satir("Property2"))
 
 
-                ddata = GDTable("select nstokID from tbStok where sKodu='" & stokKodu.Replace("'", "''") & "'", Nebimcon, "dmy")
+                ddata = GDTable("select nstokID from tbStok where sKodu='" & EscapeSql(stokKodu) & "'", Nebimcon, "dmy")
 
                 If ddata.Rows.Count = 0 Then
 
